@@ -1,0 +1,64 @@
+Option Strict On
+
+Imports TALRONOR_CommonTypes
+Imports System.Data.SqlClient
+Imports System.EnterpriseServices
+Imports System.Threading
+
+''' <summary>
+''' Required makes this write join the caller's transaction, so it commits or rolls back
+''' together with the new-database write.
+''' </summary>
+<Transaction(TransactionOption.Required)> _
+Public Class OldRequestWriter
+    Inherits ServicedComponent
+    Implements IRequestWriter
+
+    'private vars
+    Private m_ConnectionString As String = "Server=legacydb.example;Database=HelpDeskRequests;User ID=sa;Password=;"
+
+    ' WriteRequest
+    ' Purpose: writes request to database
+    Public Sub WriteRequest(ByVal request As HelpDeskRequest) Implements IRequestWriter.WriteRequest
+        Dim conn As SqlConnection
+        Dim comm As SqlCommand
+        ' Every call waits five seconds before connecting. The shared transaction stays open
+        ' for that time.
+        Try
+            ' Sleep for 5 seconds
+            Thread.Sleep(5000)
+            'create connection
+            conn = New SqlConnection(m_ConnectionString)
+            'Create SQL command
+            comm = New SqlCommand("spSubmitRequest", conn)
+            'Open connection
+            conn.Open()
+
+            'Create parameters for parameterized command
+            With comm
+                .CommandType = CommandType.StoredProcedure
+                .Parameters.Add("@name", SqlDbType.VarChar, 50).Value = request.name
+                .Parameters.Add("@date", SqlDbType.DateTime).Value = request.initDate.ToString("g")
+                .Parameters.Add("@description", SqlDbType.VarChar, 100).Value = request.description
+                ' The category goes in as its integer value; a TinyInt parameter holds only 0
+                ' to 255.
+                .Parameters.Add("@category", SqlDbType.TinyInt).Value = CInt(request.category)
+                'execute
+                .ExecuteNonQuery()
+            End With
+
+            ContextUtil.SetComplete()
+
+        Catch e As Exception
+            ' Its own source name keeps legacy failures apart from new-database failures in
+            ' the event log.
+            EventLog.WriteEntry("SolriLio.OldRequestWriter", e.Message, EventLogEntryType.Error)
+            ' The exception is not rethrown. The abort vote alone rolls back both database
+            ' writes.
+            ContextUtil.SetAbort()
+        Finally
+            conn.Close()
+        End Try
+    End Sub
+
+End Class
