@@ -19,7 +19,6 @@ Public Class frmMain
 
     <STAThread()> _
     Public Shared Sub Main()
-        System.Threading.Thread.CurrentThread.ApartmentState = System.Threading.ApartmentState.STA
         Application.Run(New frmMain())
     End Sub
 

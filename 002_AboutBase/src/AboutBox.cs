@@ -19,6 +19,8 @@ namespace AboutBase
 		{
 			//This call is required by the Windows Form Designer.
 			InitializeComponent();
+
+			SetFieldDefaults();
 		}
 		
 		//Form overrides dispose to clean up the component list.

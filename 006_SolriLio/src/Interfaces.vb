@@ -11,5 +11,5 @@ End Interface
 ''' Both writers implement this, so the handler calls each the same way.
 ''' </summary>
 Public Interface IRequestWriter
-  Sub WriteRequest(ByVal request As TALRONOR_CommonTypes.HelpDeskRequest)
+  Sub WriteRequest(ByVal request As MelleVan.localhost.HelpDeskRequest)
 End Interface

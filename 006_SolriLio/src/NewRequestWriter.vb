@@ -1,6 +1,6 @@
 Option Strict On
 
-Imports TALRONOR_CommonTypes
+Imports MelleVan.localhost
 Imports System.Data.SqlClient
 Imports System.EnterpriseServices
 

@@ -1,7 +1,7 @@
 Option Strict On
 
 Imports System.Messaging
-Imports TALRONOR_CommonTypes
+Imports MelleVan.localhost
 Imports System.EnterpriseServices
 
 ''' <summary>

@@ -1,0 +1,1 @@
+<%@ Application Inherits="ContactManager.Global" Language="C#" %>
