@@ -51,7 +51,7 @@ Public Class RequestHandlerTests
     Public Sub AnUnreachableLegacyDatabaseIsWrittenToTheEventLog()
         Dim name As String = "lost " & Guid.NewGuid().ToString("N").Substring(0, 12)
         Dim pidFile As String = IO.Path.Combine(Environment.GetEnvironmentVariable("PROJECT_DIR"), "run", "sqlserver-legacy.pid")
-        Dim before As Integer = New EventLog("Application").Entries.Count
+        Dim before As Integer = If(EventLog.Exists("Application"), New EventLog("Application").Entries.Count, 0)
         Queue(name)
         Process.GetProcessById(CInt(IO.File.ReadAllText(pidFile).Trim())).Kill()
         Try
