@@ -297,14 +297,13 @@ class SqlServerStandIn
 	{
 		size = 8;
 		if (t == typeof(int) || t == typeof(short) || t == typeof(byte) || t == typeof(sbyte) || t == typeof(ushort))
+		{
 			size = 4;
-		else if (t == typeof(long) || t == typeof(uint) || t == typeof(ulong))
 			return 0x26;
-		else if (t == typeof(DateTime))
-			return 0x6F;
-		else
-			return 0xE7;
-		return 0x26;
+		}
+		if (t == typeof(long) || t == typeof(uint) || t == typeof(ulong))
+			return 0x26;
+		return t == typeof(DateTime) ? (byte)0x6F : (byte)0xE7;
 	}
 
 	static void TypeInfo(BinaryWriter w, byte type, int size)
@@ -343,11 +342,9 @@ class SqlServerStandIn
 		}
 		else
 		{
+			// INTN of any size: its low-order bytes, little-endian.
 			w.Write((byte)size);
-			if (size == 4)
-				w.Write(Convert.ToInt32(value));
-			else
-				w.Write(Convert.ToInt64(value));
+			w.Write(BitConverter.GetBytes(Convert.ToInt64(value)), 0, size);
 		}
 	}
 
@@ -394,13 +391,7 @@ class SqlServerStandIn
 		w.Write(0);
 		w.Write((ushort)0x0009);
 		TypeInfo(w, type, size);
-		if (type == 0x26 && size < 4 && !(value == null || value is DBNull))
-		{
-			w.Write((byte)size);
-			w.Write(BitConverter.GetBytes(Convert.ToInt64(value)), 0, size);
-		}
-		else
-			Value(w, type, size, value);
+		Value(w, type, size, value);
 	}
 
 	static void Error(BinaryWriter w, int number, string message)

@@ -8,7 +8,7 @@ Public Class ContactManagerPagesTests
 
     Private Const SiteUrl As String = "http://localhost:8080/"
 
-    ' One browser session: its cookie and the last page it got.
+    ' One browser session: its cookie, and the last page it got and that page's address.
     Private Class Browser
         Inherits WebClient
         Private ReadOnly Cookies As New CookieContainer()
@@ -21,22 +21,15 @@ Public Class ContactManagerPagesTests
             Return request
         End Function
 
-        Public Function [Get](ByVal path As String) As String
-            Address = SiteUrl & path
-            Page = DownloadString(Address)
-            Address = ResponseUri()
-            Return Page
-        End Function
-
-        Private Function ResponseUri() As String
-            Return If(LastUri Is Nothing, Address, LastUri)
-        End Function
-
-        Private LastUri As String
         Protected Overrides Function GetWebResponse(ByVal request As WebRequest) As WebResponse
             Dim response As WebResponse = MyBase.GetWebResponse(request)
-            LastUri = response.ResponseUri.ToString()
+            Address = response.ResponseUri.ToString()
             Return response
+        End Function
+
+        Public Function [Get](ByVal path As String) As String
+            Page = DownloadString(SiteUrl & path)
+            Return Page
         End Function
 
         ' Posts the page's form back as a click on the link named text, with fields filled in.
@@ -56,9 +49,8 @@ Public Class ContactManagerPagesTests
             form("__EVENTTARGET") = Regex.Match(Page, "__doPostBack\(&#39;([^&]+)&#39;,&#39;&#39;\)"">" & text & "<").Groups(1).Value
             form("__EVENTARGUMENT") = ""
             Dim action As String = Regex.Match(Page, "<form[^>]* action=""([^""]*)""").Groups(1).Value
-            Address = New Uri(New Uri(Address), WebUtility.HtmlDecode(action)).ToString()
-            Page = System.Text.Encoding.UTF8.GetString(UploadValues(Address, form))
-            Address = ResponseUri()
+            Dim target As New Uri(New Uri(Address), WebUtility.HtmlDecode(action))
+            Page = System.Text.Encoding.UTF8.GetString(UploadValues(target, form))
             Return Page
         End Function
     End Class
