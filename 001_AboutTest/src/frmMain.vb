@@ -72,6 +72,7 @@ Public Class frmMain
 
         ' Modal with this form as owner; blocks until the dialog closes.
         objAboutBox.ShowDialog(Me)
+        objAboutBox.Dispose()
 
     End Sub
 

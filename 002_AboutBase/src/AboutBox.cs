@@ -307,7 +307,8 @@ namespace AboutBase
 			RegistryKey OpenKey = Registry.LocalMachine;
 			try {
 				RegistryKey MyKey = OpenKey.OpenSubKey(KeyName);
-				KeyVal = StringType.FromObject(MyKey.GetValue(SubKeyRef, '\0'));
+				KeyVal = StringType.FromObject(MyKey.GetValue(SubKeyRef, ""));
+				MyKey.Close();
 			} catch (System.Exception exc) {
 				Console.WriteLine("GetKeyValue - Error: " + exc.Message.ToString());
 			}

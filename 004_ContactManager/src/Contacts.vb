@@ -8,7 +8,7 @@ Public Class Contacts
     Public Shared Function List(ByVal BeginsWith As String) As DataSet
 
         '// 1) Create connection
-        Dim myConnection As New SqlConnection("server=localhost;uid=sa;pwd=;database=contactmanager")
+        Dim myConnection As New SqlConnection(ConfigurationManager.ConnectionStrings("contactmanager").ConnectionString)
         '// 2) Create Command
         Dim myCommand As New SqlCommand("ContactsListByLetter", myConnection)
         '// 3) Set command type
@@ -36,7 +36,7 @@ Public Class Contacts
     Public Shared Function GetDetails(ByVal ContactId As Integer) As DataSet
 
         '// 1) Create connection
-        Dim myConnection As New SqlConnection("server=localhost;uid=sa;pwd=;database=contactmanager")
+        Dim myConnection As New SqlConnection(ConfigurationManager.ConnectionStrings("contactmanager").ConnectionString)
         '// 2) Create Command
         Dim myCommand As New SqlCommand("ContactsGetDetailsById", myConnection)
         '// 3) Set command type
@@ -63,7 +63,7 @@ Public Class Contacts
     Public Shared Function GetBlankContact() As DataSet
 
         '// 1) Create connection
-        Dim myConnection As New SqlConnection("server=localhost;uid=sa;pwd=;database=contactmanager")
+        Dim myConnection As New SqlConnection(ConfigurationManager.ConnectionStrings("contactmanager").ConnectionString)
         '// 2) Create Command
         Dim myCommand As New SqlCommand("ContactsGetBlankContact", myConnection)
         '// 3) Set command type
@@ -93,7 +93,7 @@ Public Class Contacts
                                ByVal Email As String) As Integer
 
         '// 1) Create connection
-        Dim myConnection As New SqlConnection("server=localhost;uid=sa;pwd=;database=contactmanager")
+        Dim myConnection As New SqlConnection(ConfigurationManager.ConnectionStrings("contactmanager").ConnectionString)
         '// 2) Create Command
         Dim myCommand As New SqlCommand("ContactsAdd", myConnection)
         '// 3) Set command type
@@ -145,7 +145,7 @@ Public Class Contacts
                                ByVal Email As String)
 
         '// 1) Create connection
-        Dim myConnection As New SqlConnection("server=localhost;uid=sa;pwd=;database=contactmanager")
+        Dim myConnection As New SqlConnection(ConfigurationManager.ConnectionStrings("contactmanager").ConnectionString)
         '// 2) Create Command
         Dim myCommand As New SqlCommand("ContactsUpdate", myConnection)
         '// 3) Set command type

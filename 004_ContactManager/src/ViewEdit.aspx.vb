@@ -38,7 +38,7 @@ Public Class ViewEdit
             cid = 0
         End If
 
-        Session("ContactId") = cid
+        If Not (IsPostBack) Then Session("ContactId") = cid
 
         If Not (IsPostBack) Then Bind_Contact(Session("ContactId"))
 

@@ -20,9 +20,8 @@ Public Class WebForm1
         'Put user code to initialize the page here
 
         DataList1.DataSource = Contacts.List("a")
-        DataList1.DataBind()
-
         DataList1.EditItemIndex = 1
+        DataList1.DataBind()
 
     End Sub
 End Class

@@ -14,7 +14,7 @@ Public Class NewRequestWriter
     Implements IRequestWriter
 
     'private vars
-    Private m_ConnectionString As String = "Server=(local);Database=HelpDeskRequests;User ID=sa;Password=;"
+    Private m_ConnectionString As String = ConfigurationManager.ConnectionStrings("HelpDeskRequests").ConnectionString
 
     ' WriteRequest
     ' Purpose: writes request to database
@@ -34,7 +34,7 @@ Public Class NewRequestWriter
             With comm
                 .CommandType = CommandType.StoredProcedure
                 .Parameters.Add("@name", SqlDbType.VarChar, 50).Value = request.name
-                .Parameters.Add("@date", SqlDbType.DateTime).Value = request.initDate.ToString("g")
+                .Parameters.Add("@date", SqlDbType.DateTime).Value = request.initDate
                 .Parameters.Add("@description", SqlDbType.VarChar, 100).Value = request.description
                 ' The category goes in as its integer value; a TinyInt parameter holds only 0
                 ' to 255.

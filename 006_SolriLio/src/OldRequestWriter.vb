@@ -15,7 +15,7 @@ Public Class OldRequestWriter
     Implements IRequestWriter
 
     'private vars
-    Private m_ConnectionString As String = "Server=legacydb.example;Database=HelpDeskRequests;User ID=sa;Password=;"
+    Private m_ConnectionString As String = ConfigurationManager.ConnectionStrings("LegacyHelpDeskRequests").ConnectionString
 
     ' WriteRequest
     ' Purpose: writes request to database
@@ -38,7 +38,7 @@ Public Class OldRequestWriter
             With comm
                 .CommandType = CommandType.StoredProcedure
                 .Parameters.Add("@name", SqlDbType.VarChar, 50).Value = request.name
-                .Parameters.Add("@date", SqlDbType.DateTime).Value = request.initDate.ToString("g")
+                .Parameters.Add("@date", SqlDbType.DateTime).Value = request.initDate
                 .Parameters.Add("@description", SqlDbType.VarChar, 100).Value = request.description
                 ' The category goes in as its integer value; a TinyInt parameter holds only 0
                 ' to 255.

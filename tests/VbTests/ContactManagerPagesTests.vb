@@ -113,6 +113,8 @@ Public Class ContactManagerPagesTests
         fields("FName") = "New"
         fields("State") = "NY"
         StringAssert.Contains("<b>New " & lastName & "</b>", browser.Click("Update", fields))
+        ' The postback from Edit keeps the contact just added.
+        StringAssert.Contains("value=""" & lastName & """", browser.Click("Edit"))
         StringAssert.Contains(lastName & ", New", browser.Get("ContactsByLetter.aspx"))
     End Sub
 
@@ -135,8 +137,11 @@ Public Class ContactManagerPagesTests
     Public Sub WebForm1ListsTheContactsBeginningWithA()
         Dim lastName As String = "a" & ContactsTests.NewLastName()
         NewContact(lastName)
+        NewContact("a" & ContactsTests.NewLastName())
         Dim page As String = New Browser().Get("WebForm1.aspx")
-        StringAssert.Contains(lastName & ", Pat", page)
+        StringAssert.Contains(lastName, page)
+        ' The second contact is shown in its edit template.
+        Assert.AreEqual(1, Regex.Matches(page, "type=""text""").Count)
         StringAssert.DoesNotContain("<td>Q", page)
     End Sub
 
