@@ -38,9 +38,10 @@ Public Class ViewEdit
             cid = 0
         End If
 
-        If Not (IsPostBack) Then Session("ContactId") = cid
-
-        If Not (IsPostBack) Then Bind_Contact(Session("ContactId"))
+        If Not (IsPostBack) Then
+            Session("ContactId") = cid
+            Bind_Contact(Session("ContactId"))
+        End If
 
     End Sub
 
