@@ -16,8 +16,7 @@ namespace MelleVan.localhost {
         public bool ProcessRequest([System.Xml.Serialization.XmlElementAttribute(IsNullable = false)] HelpDeskRequest request) {
             // This name must match the web method, because Invoke uses it to find the attribute
             // metadata above.
-            string check1 = "ProcessRequest";
-            object[] results = this.Invoke(check1, new object[] { request});
+            object[] results = this.Invoke("ProcessRequest", new object[] { request});
             // The wrapped response holds one element, the boolean result, so index 0 is the only
             // value.
             return ((bool)(results[0]));
@@ -25,9 +24,8 @@ namespace MelleVan.localhost {
         
         [System.Diagnostics.DebuggerStepThroughAttribute()]
         public System.IAsyncResult BeginProcessRequest(HelpDeskRequest request, System.AsyncCallback callback, object asyncState) {
-            string check1 = "ProcessRequest";
             // Pass the IAsyncResult returned here to EndProcessRequest to get the result.
-            return this.BeginInvoke(check1, new object[] { request}, callback, asyncState);
+            return this.BeginInvoke("ProcessRequest", new object[] { request}, callback, asyncState);
         }
         
         [System.Diagnostics.DebuggerStepThroughAttribute()]
