@@ -17,13 +17,7 @@ namespace SplashTest
 			[MethodImplAttribute(MethodImplOptions.Synchronized)]
 			set
 			{
-				if (_lblStatusInfo != null)
-				{
-				}
 				_lblStatusInfo = value;
-				if (_lblStatusInfo != null)
-				{
-				}
 			}
 		}
 
