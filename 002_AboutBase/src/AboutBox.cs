@@ -104,7 +104,7 @@ namespace AboutBase
 #endregion
 		private void AboutBox_Load(System.Object sender, System.EventArgs e)
 		{
-			if (!Information.IsNothing(this.Owner))
+			if (this.Owner != null)
 				this.Icon = this.Owner.Icon;
 		}
 
@@ -234,22 +234,22 @@ namespace AboutBase
 				string strType = null;
 				for (intCount = 0; intCount <= objAttributes.Length - 1; intCount++) {
 					strType = objAttributes[intCount].GetType().ToString();
-					if (StringType.StrCmp(strType, "System.Reflection.AssemblyCompanyAttribute", false) == 0) {
+					if (strType == "System.Reflection.AssemblyCompanyAttribute") {
 						AssemblyCompanyAttribute acaThis = (AssemblyCompanyAttribute)objAttributes[intCount];
 						aaThis.Company = acaThis.Company.ToString();
-					} else if (StringType.StrCmp(strType, "System.Reflection.AssemblyCopyrightAttribute", false) == 0) {
+					} else if (strType == "System.Reflection.AssemblyCopyrightAttribute") {
 						AssemblyCopyrightAttribute acrThis = (AssemblyCopyrightAttribute)objAttributes[intCount];
 						aaThis.Copyright = acrThis.Copyright.ToString();
-					} else if (StringType.StrCmp(strType, "System.Reflection.AssemblyDescriptionAttribute", false) == 0) {
+					} else if (strType == "System.Reflection.AssemblyDescriptionAttribute") {
 						AssemblyDescriptionAttribute adaThis = (AssemblyDescriptionAttribute)objAttributes[intCount];
 						aaThis.Description = adaThis.Description.ToString();
-					} else if (StringType.StrCmp(strType, "System.Reflection.AssemblyProductAttribute", false) == 0) {
+					} else if (strType == "System.Reflection.AssemblyProductAttribute") {
 						AssemblyProductAttribute apaThis = (AssemblyProductAttribute)objAttributes[intCount];
 						aaThis.Product = apaThis.Product.ToString();
-					} else if (StringType.StrCmp(strType, "System.Reflection.AssemblyTrademarkAttribute", false) == 0) {
+					} else if (strType == "System.Reflection.AssemblyTrademarkAttribute") {
 						AssemblyTrademarkAttribute atmThis = (AssemblyTrademarkAttribute)objAttributes[intCount];
 						aaThis.Trademark = atmThis.Trademark.ToString();
-					} else if (StringType.StrCmp(strType, "System.Reflection.AssemblyTitleAttribute", false) == 0) {
+					} else if (strType == "System.Reflection.AssemblyTitleAttribute") {
 						AssemblyTitleAttribute aatThis = (AssemblyTitleAttribute)objAttributes[intCount];
 						aaThis.Title = aatThis.Title.ToString();
 					}
@@ -297,20 +297,19 @@ namespace AboutBase
 				}
 				System.Windows.Forms.MessageBox.Show("System Information is unavailable at this time (" + sKey + ").", "AboutBox", System.Windows.Forms.MessageBoxButtons.OK);
 			} catch (System.Exception exc) {
-				Console.WriteLine("ShowSysInfo - Error: " + exc.Message.ToString());
+				Console.WriteLine("ShowSysInfo - Error: " + exc.Message);
 				System.Windows.Forms.MessageBox.Show("System Information is unavailable at this time (error reading registry).", "AboutBox", System.Windows.Forms.MessageBoxButtons.OK);
 			}
 		}
 
-		private bool GetHKLMValue(string KeyName, string SubKeyRef, ref string KeyVal)
+		private bool GetHKLMValue(string KeyName, string ValueName, ref string KeyVal)
 		{
-			RegistryKey OpenKey = Registry.LocalMachine;
 			try {
-				RegistryKey MyKey = OpenKey.OpenSubKey(KeyName);
-				KeyVal = StringType.FromObject(MyKey.GetValue(SubKeyRef, ""));
+				RegistryKey MyKey = Registry.LocalMachine.OpenSubKey(KeyName);
+				KeyVal = StringType.FromObject(MyKey.GetValue(ValueName, ""));
 				MyKey.Close();
 			} catch (System.Exception exc) {
-				Console.WriteLine("GetKeyValue - Error: " + exc.Message.ToString());
+				Console.WriteLine("GetKeyValue - Error: " + exc.Message);
 			}
 
 			return (KeyVal != null && KeyVal.Length > 0);
