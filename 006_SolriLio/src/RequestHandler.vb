@@ -36,11 +36,11 @@ Public Class RequestHandler
 
       'Start processing message
       '  Submit to both database
-      Dim reqWriter1 As IRequestWriter = New NewRequestWriter()
-      reqWriter1.WriteRequest(CType(msg.Body, HelpDeskRequest))
+      Dim newReqWriter As IRequestWriter = New NewRequestWriter()
+      newReqWriter.WriteRequest(CType(msg.Body, HelpDeskRequest))
 
-      Dim reqWriter2 As IRequestWriter = New OldRequestWriter()
-      reqWriter2.WriteRequest(CType(msg.Body, HelpDeskRequest))
+      Dim oldReqWriter As IRequestWriter = New OldRequestWriter()
+      oldReqWriter.WriteRequest(CType(msg.Body, HelpDeskRequest))
 
       ' This commits only if both writers also voted complete. An abort from either one rolls
       ' everything back.
